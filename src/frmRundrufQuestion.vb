@@ -1,0 +1,23 @@
+Public Class frmRundrufQuestion
+
+    Private Sub frmRundrufQuestion_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Me.Text = modMain.AppName
+    End Sub
+    ''' <summary>
+    ''' Returns DialogResult.Yes, which means skipping the Rundruf ("OHNE").
+    ''' </summary>
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+        Close()
+    End Sub
+
+    ''' <summary>
+    ''' Returns DialogResult.No, which means running the Rundruf ("MIT").
+    ''' </summary>
+    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
+        Close()
+    End Sub
+
+    Private Sub btnCancel_Click(sender As Object, e As EventArgs) Handles btnCancel.Click
+        Close()
+    End Sub
+End Class
