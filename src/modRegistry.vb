@@ -81,4 +81,25 @@ Module modRegistry
 		Return ""
 	End Function
 
+	''' <summary>
+	''' Kontextmenüeintrag anlegen: HKEY_CLASSES_ROOT\SystemFileAssociations\extension\shell\menuText\command
+	''' </summary>
+	Sub AddToExplorerContextMenuSystem(extension As String, menuText As String, command As String)
+		Registry.ClassesRoot.CreateSubKey("SystemFileAssociations\" & extension & "\shell\" & menuText & "\command").SetValue("", command)
+	End Sub
+
+	''' <summary>
+	''' Kontextmenüeintrag unter SystemFileAssociations samt Unterschlüsseln entfernen
+	''' </summary>
+	Sub RemoveFromExplorerContextMenuSystem(extension As String, menuText As String)
+		Registry.ClassesRoot.DeleteSubKeyTree("SystemFileAssociations\" & extension & "\shell\" & menuText, False)
+	End Sub
+
+	''' <summary>
+	''' Kontextmenüeintrag an der veralteten Stelle HKEY_CLASSES_ROOT\progId\shell entfernen
+	''' </summary>
+	Sub RemoveFromExplorerContextMenu(progId As String, menuText As String)
+		Registry.ClassesRoot.DeleteSubKeyTree(progId & "\shell\" & menuText, False)
+	End Sub
+
 End Module
