@@ -21,3 +21,26 @@ cat > ~/.mono/config <<CONF
   <dllmap dll="kernel32.dll" target="$stubs/kernel32/libkernel32.so" os="!windows"/>
 </configuration>
 CONF
+
+# the GARVETRA-LIVE service, the update host and the connection test: this machine
+hosts="www.garvetra-live.example tools.garvetra-live.example www.connection-test.example"
+grep -q "www.garvetra-live.example" /etc/hosts || echo "127.0.0.1 $hosts" >> /etc/hosts
+
+# a CA and a certificate for the three names, the CA trusted by Mono, the certificate
+# placed for Mono's HttpListener on port 443
+certs=~/.config/.mono/httplistener
+if [ ! -f "$certs/443.pvk" ]; then
+  mkdir -p "$certs"
+  tmp=$(mktemp -d)
+  openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj "/CN=GARVETRA stand-in CA" \
+    -keyout "$tmp/ca.key" -out "$tmp/ca.crt"
+  openssl req -newkey rsa:2048 -nodes -subj "/CN=www.garvetra-live.example" \
+    -keyout "$tmp/server.key" -out "$tmp/server.csr"
+  printf 'subjectAltName=DNS:www.garvetra-live.example,DNS:tools.garvetra-live.example,DNS:www.connection-test.example\n' > "$tmp/san.ext"
+  openssl x509 -req -in "$tmp/server.csr" -CA "$tmp/ca.crt" -CAkey "$tmp/ca.key" -CAcreateserial \
+    -days 3650 -extfile "$tmp/san.ext" -out "$tmp/server.crt"
+  openssl x509 -in "$tmp/server.crt" -outform DER -out "$certs/443.cer"
+  openssl rsa -in "$tmp/server.key" -outform PVK -pvk-none -out "$certs/443.pvk"
+  cert-sync --user "$tmp/ca.crt"
+  rm -rf "$tmp"
+fi
