@@ -44,3 +44,16 @@ if [ ! -f "$certs/443.pvk" ]; then
   cert-sync --user "$tmp/ca.crt"
   rm -rf "$tmp"
 fi
+
+# the server and Banking ZV's command line, built into bin/out of their folders
+dotnet build "$stubs/server/server.vbproj" -o "$stubs/server/bin/out" -nologo -v q
+dotnet build "$stubs/TopBanking/TopBanking.vbproj" -o "$stubs/TopBanking/bin/out" -nologo -v q
+# Banking ZV's uninstall entry in Mono's registry, where FindBankingExePath looks for it
+uninstall=/etc/mono/registry/LocalMachine/software/microsoft/windows/currentversion/uninstall/bankingzv
+mkdir -p "$uninstall"
+cat > "$uninstall/values.xml" <<XML
+<values>
+<value name="DisplayName" type="string">BankingZV</value>
+<value name="InstallLocation" type="string">$stubs/TopBanking/bin/out</value>
+</values>
+XML
