@@ -305,7 +305,7 @@ Module modMain
                                             End If
 
                                             If Not contoDate.ContainsKey(currentRow(2)) And currentRow(2) <> "" And currentRow(8) = "GIRO" Then
-                                                If header(15) = "CurBalAmt" And Not currentRow(16) = "" Then
+                                                If header(16) = "CurBalAmt" And Not currentRow(16) = "" Then
                                                     contoDate.Add(currentRow(2), currentRow(16))
                                                 Else
                                                     contoDate.Add(currentRow(2), currentRow(13))
