@@ -321,8 +321,8 @@ Public Class frmSettings
         End If
 
         ' CSV and SUPA of one login share the single setting nameN_aktiv. A box is ticked only
-        ' when the shared verb exists and that flag is "1". In cmdSave_Click the SUPA pass runs
-        ' after the CSV pass, so the SUPA box decides the stored flag.
+        ' when the shared verb exists and that flag is "1". In cmdSave_Click an unticked box
+        ' clears the flag only when the other box of that login is unticked too.
         If RegKeyExistsCSV() Then
             If MyGetSetting(AppNameSetting, "login", "name1_aktiv", "") = "1" Then
                 chkCSV1.Checked = True
@@ -849,7 +849,7 @@ Public Class frmSettings
             If submit Then
                 If CheckBox.Text = ".PDF" Then
                     ContextRemovePDF_NEW(sender)
-                ElseIf CheckBox.Text = ".CSV" Or CheckBox.Text = ".SUPA" Then
+                ElseIf (CheckBox.Text = ".CSV" Or CheckBox.Text = ".SUPA") And Not Controls.OfType(Of CheckBox).Any(Function(c) c.Tag = sender.Tag And c.Text <> ".PDF" And c.Checked) Then
                     Call MySaveSetting("login", sender.Tag & "_aktiv", "0")
                 End If
             End If
