@@ -23,6 +23,7 @@ Public Class ConfigurationTests
         Click("^Datentresor-Token$", x:=200) : Type("vt123")
         Click("^Datentresor-Passwort$", x:=200) : Type("geheim")
         Click("^Speichern$")
+        Threading.Thread.Sleep(4000) ' Mono writes a changed registry key to disk 3 s later
         Click("^Beenden$")
         Assert.True(Ended(program))
 
@@ -87,6 +88,7 @@ Public Class ConfigurationTests
         Dim program = Start(folder)
         Click("^\.PDF$")
         Click("^Speichern$")
+        Threading.Thread.Sleep(4000)
         Click("^Beenden$")
         Assert.True(Ended(program))
         Assert.False(Directory.Exists(ClassesRoot.KeyFolder(verb)))

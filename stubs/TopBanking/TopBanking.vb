@@ -82,7 +82,7 @@ Module TopBanking
             If Not options.TryGetValue("-AcctIBAN", iban) OrElse Not accounts.Any(Function(a) a(1) = iban) OrElse Not File.Exists(options("-ImportPaymts")) Then Return InvalidImport
             Dim lines = File.ReadAllText(options("-ImportPaymts")).Split(ControlChars.Lf).Select(Function(l) l.TrimEnd(ControlChars.Cr)).Where(Function(l) l <> "").ToList()
             Dim column = If(lines.Count > 1, Array.IndexOf(lines(0).Split(ControlChars.Tab), "OwnrAcctIBAN"), -1)
-            If column < 0 OrElse lines.Skip(1).Any(Function(l) l.Split(ControlChars.Tab).ElementAtOrDefault(column) <> iban) Then Return InvalidImport
+            If column < 0 OrElse lines.Skip(1).Any(Function(l) l.Split(ControlChars.Tab).ElementAtOrDefault(column)?.Replace(" ", "") <> iban) Then Return InvalidImport
             File.AppendAllLines(wallet, lines.Skip(1).Select(Function(l) "Paymt" & vbTab & iban & vbTab & l))
             Return 0
         End If
