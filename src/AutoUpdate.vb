@@ -29,9 +29,10 @@ Namespace AutoUpdate
             End Try
 
             For Each row In updateList.Split(vbLf)
-                Dim parts = row.Trim.Split(";"c)
-                If parts(0).Trim <> "" AndAlso IsNewer(parts(0).Trim, If(parts.Length > 1, parts(1).Trim, "")) Then
-                    result.Add(parts(0).Trim)
+                Dim parts = row.Split(";"c)
+                Dim fileName = parts(0).Trim
+                If fileName <> "" AndAlso IsNewer(fileName, If(parts.Length > 1, parts(1).Trim, "")) Then
+                    result.Add(fileName)
                 End If
             Next
             Return result

@@ -77,7 +77,8 @@ Public Class BankingTests
 
     <Fact>
     Public Sub SplitSepaXmlRules()
-        Dim main As New frmMain()
+        ' splitSepaXml uses nothing of the form, so it needs no window (and no X display)
+        Dim main = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(frmMain)), frmMain)
         Dim file = PaymentFile("teile.fibub4wxml", IbanA)
         Assert.Equal("<Document/>" & vbLf, IO.File.ReadAllText(main.splitSepaXml(file, "first")))
         Assert.StartsWith("OwnrAcctIBAN" & vbTab, IO.File.ReadAllText(main.splitSepaXml(file, "second")))

@@ -36,8 +36,8 @@ static void trim(const char *s, size_t len, char *buf) {
     buf[len] = 0;
 }
 
-/* The lines of the file are walked; for the key in the section, *value_at and *value_len
- * give the value's place in the text. *insert_at is where a new key of the section goes
+/* The lines of the file are walked; for the key in the section, *line_at and *line_end
+ * give its line's place in the text. *insert_at is where a new key of the section goes
  * (after its last line), or -1 when the section is missing. Returns 1 when the key was found. */
 static int find(const char *text, const char *section, const char *key,
                 long *line_at, long *line_end, long *insert_at) {
