@@ -116,6 +116,7 @@ Module modMain
                         Dim response As WebResponse = request.GetResponse
                         Dim reader As New StreamReader(response.GetResponseStream())
                         Dim returnFromServer As [String] = reader.ReadToEnd()
+                        response.Close()
                         writeLogProgress("API ABRUF: " & returnFromServer)
                         If String.IsNullOrEmpty(returnFromServer) Then
                             MessageBox.Show("Abruf der Datumsangaben für Zugang """ & konton(count, 0) & """ war nicht erfolgreich!", AppName, MessageBoxButtons.OK, MessageBoxIcon.Error)

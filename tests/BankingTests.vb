@@ -2,7 +2,7 @@ Public Class BankingTests
     Inherits ProgramTest
 
     Private Const IbanA = "DE02120300000000202051", IbanB = "DE11520513735120710131", Card = "4111222233334444"
-    Private Const IbanC = "DE89370400440532013000", IbanD = "DE44500105175407324931"
+    Private Const IbanC = "DE89370400440532013000", IbanD = "DE44500105175407324931", IbanE = "DE12500105170648489890"
     Private ReadOnly data As String
     Private ReadOnly vault As String = Path.Combine(NewFolder(), "tresor.sub")
     Private ReadOnly logs As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), LocalData)
@@ -16,6 +16,7 @@ Public Class BankingTests
             "Acct" & vbTab & "" & vbTab & Card & vbTab & "CRDC" & vbTab & "20.00" & vbTab & "DBIT" & vbTab & "",
             "Acct" & vbTab & IbanC & vbTab & "532013000" & vbTab & "GIRO" & vbTab & "5.00" & vbTab & "CRDT" & vbTab & "5.00",
             "Acct" & vbTab & IbanD & vbTab & "7324931" & vbTab & "GIRO" & vbTab & "1.00" & vbTab & "CRDT" & vbTab & "1.00",
+            "Acct" & vbTab & IbanE & vbTab & "648489890" & vbTab & "GIRO" & vbTab & "7.00" & vbTab & "CRDT" & vbTab & "7.00",
             "Bookg" & vbTab & IbanA & vbTab & "2026-12-10" & vbTab & "-20.00" & vbTab & "Miete",
             "Bookg" & vbTab & Card & vbTab & "2026-12-05" & vbTab & "-9.99" & vbTab & "Karte"}) & vbLf)
     End Sub
@@ -115,14 +116,16 @@ Public Class BankingTests
         Assert.Null(Imported(TokenB, IbanD))
     End Sub
 
-    ''' <summary>Job 10: the dates come from the service; a 1970 date is skipped; no question, no closing message.</summary>
+    ''' <summary>Job 10: each login's dates come from the service; a 1970 date is skipped; no question, no closing message.</summary>
     <Fact>
     Public Sub AutomatikTakesDatesFromService()
-        IO.File.WriteAllText(Path.Combine(data, TokenB, "konten.txt"), IbanC & ";2026-12-01" & vbLf & IbanD & ";1970-01-01" & vbLf)
-        Dim program = Start(BankingZV("[login]", "name1_token=" & TokenB, "[kontonr]", "name1=" & IbanC & "|" & IbanD), "-automatik")
+        IO.File.WriteAllText(Path.Combine(data, TokenA, "konten.txt"), IbanC & ";2026-12-01" & vbLf)
+        IO.File.WriteAllText(Path.Combine(data, TokenB, "konten.txt"), IbanE & ";2026-12-01" & vbLf & IbanD & ";1970-01-01" & vbLf)
+        Dim program = Start(BankingZV("[login]", "name1_token=" & TokenA, "name2_token=" & TokenB, "[kontonr]", "name1=" & IbanC, "name2=" & IbanE & "|" & IbanD), "-automatik")
         Assert.True(Ended(program))
         Assert.Equal(0, program.ExitCode)
-        Assert.Equal("5.00", Imported(TokenB, IbanC))
+        Assert.Equal("5.00", Imported(TokenA, IbanC))
+        Assert.Equal("7.00", Imported(TokenB, IbanE))
         Assert.Null(Imported(TokenB, IbanD))
     End Sub
 
