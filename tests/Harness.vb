@@ -41,7 +41,8 @@ Public MustInherit Class ProgramTest
     Implements IDisposable
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Process.Start("pkill", "-f GARVETRA-LIVE-Transfer.exe").WaitForExit()
+        ' only the copies in the folders made by NewFolder
+        Process.Start("pkill", "-f " & Harness.Q(Path.Combine(Path.GetTempPath(), Harness.FolderPrefix) & "[0-9a-f]+/GARVETRA-LIVE-Transfer\.exe")).WaitForExit()
     End Sub
 End Class
 
@@ -60,6 +61,7 @@ Public Module Harness
     Public Const TokenB = "bbbb1234-ab12-abc12-ab12-abcdef123456"
     Public Const AppTitle = "^GARVETRA-LIVE-Transfer$"
     Public Const LocalData = "GARVETRA-LIVE-Transfer"
+    Public Const FolderPrefix = "garvetra-test-"
 
     Public ReadOnly Property Repo As String
         Get
@@ -76,7 +78,7 @@ Public Module Harness
     End Function
 
     Public Function NewFolder() As String
-        Dim folder = Path.Combine(Path.GetTempPath(), "garvetra-test-" & Guid.NewGuid().ToString("N"))
+        Dim folder = Path.Combine(Path.GetTempPath(), FolderPrefix & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(folder)
         Return folder
     End Function
