@@ -1055,24 +1055,24 @@ Public Class frmSettings
             'Fibustarxml
             My.Computer.Registry.ClassesRoot.CreateSubKey(".fibustarxml").SetValue("", "Fibustarxml", RegistryValueKind.String)
             ' ",2" selects the icon with index 2 inside the executable. The open command is the
-            ' exe path followed by "%l", the long path of the opened file.
+            ' quoted exe path followed by "%l", the long path of the opened file.
             My.Computer.Registry.ClassesRoot.CreateSubKey(".fibustarxml\DefaultIcon").SetValue("", Application.ExecutablePath & ",2", RegistryValueKind.String)
-            My.Computer.Registry.ClassesRoot.CreateSubKey("Fibustarxml\shell\open\command").SetValue("", Application.ExecutablePath & " ""%l""" & " ", RegistryValueKind.String)
+            My.Computer.Registry.ClassesRoot.CreateSubKey("Fibustarxml\shell\open\command").SetValue("", """" & Application.ExecutablePath & """ ""%l""" & " ", RegistryValueKind.String)
 
             'Fibuxml
             My.Computer.Registry.ClassesRoot.CreateSubKey(".fibuxml").SetValue("", "Fibuxml", RegistryValueKind.String)
             My.Computer.Registry.ClassesRoot.CreateSubKey(".fibuxml\DefaultIcon").SetValue("", Application.ExecutablePath & ",2", RegistryValueKind.String)
-            My.Computer.Registry.ClassesRoot.CreateSubKey("Fibuxml\shell\open\command").SetValue("", Application.ExecutablePath & " ""%l""" & " ", RegistryValueKind.String)
+            My.Computer.Registry.ClassesRoot.CreateSubKey("Fibuxml\shell\open\command").SetValue("", """" & Application.ExecutablePath & """ ""%l""" & " ", RegistryValueKind.String)
 
             'Fibub4wxml
             My.Computer.Registry.ClassesRoot.CreateSubKey(".fibub4wxml").SetValue("", "Fibub4wxml", RegistryValueKind.String)
             My.Computer.Registry.ClassesRoot.CreateSubKey(".fibub4wxml\DefaultIcon").SetValue("", Application.ExecutablePath & ",2", RegistryValueKind.String)
-            My.Computer.Registry.ClassesRoot.CreateSubKey("Fibub4wxml\shell\open\command").SetValue("", Application.ExecutablePath & " ""%l""" & " ", RegistryValueKind.String)
+            My.Computer.Registry.ClassesRoot.CreateSubKey("Fibub4wxml\shell\open\command").SetValue("", """" & Application.ExecutablePath & """ ""%l""" & " ", RegistryValueKind.String)
 
             'B4wrundruf
             My.Computer.Registry.ClassesRoot.CreateSubKey(".b4wrundruf").SetValue("", "B4wrundruf", RegistryValueKind.String)
             My.Computer.Registry.ClassesRoot.CreateSubKey(".b4wrundruf\DefaultIcon").SetValue("", Application.ExecutablePath & ",2", RegistryValueKind.String)
-            My.Computer.Registry.ClassesRoot.CreateSubKey("B4wrundruf\shell\open\command").SetValue("", Application.ExecutablePath & " ""%l""" & " ", RegistryValueKind.String)
+            My.Computer.Registry.ClassesRoot.CreateSubKey("B4wrundruf\shell\open\command").SetValue("", """" & Application.ExecutablePath & """ ""%l""" & " ", RegistryValueKind.String)
         Catch ex As Exception
             ' The first failure skips the remaining file types; the message is shown and saving
             ' continues.

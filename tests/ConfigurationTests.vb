@@ -37,7 +37,7 @@ Public Class ConfigurationTests
         Assert.Equal(Q(Path.Combine(folder, "GARVETRA-LIVE-Transfer.exe")) & " ""name1"" ""%1""", ClassesRoot.DefaultValue(VerbAnna & "\command").Replace("\", "/").Replace("//", "/"))
         Assert.Contains("""bankdaten""", ClassesRoot.DefaultValue(VerbCsv & "\command"))
         Assert.Equal("Fibub4wxml", ClassesRoot.DefaultValue(".fibub4wxml"))
-        Assert.EndsWith("""%l"" ", ClassesRoot.DefaultValue("Fibub4wxml\shell\open\command"))
+        Assert.Equal(Q(Path.Combine(folder, "GARVETRA-LIVE-Transfer.exe")) & " ""%l"" ", ClassesRoot.DefaultValue("Fibub4wxml\shell\open\command"))
     End Sub
 
     ''' <summary>Job 2: the account numbers of a login are shown one a box, cleaned to 0-9A-Z and saved as "A|B".</summary>
