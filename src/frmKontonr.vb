@@ -68,19 +68,19 @@ Public Class frmKontonr
     End Sub
 
     Private Sub cmdOK_Click(sender As Object, e As EventArgs) Handles cmdOK.Click
-        ' The pattern is case-sensitive, so lowercase letters, spaces and dashes are removed:
-        ' "12-34 ab" becomes "1234".
+        ' Letters are upper-cased first, then spaces, dashes and other characters are removed:
+        ' "12-34 ab" becomes "1234AB".
         Dim regex As Regex = New Regex("[^0-9A-Z]")
-        txtKontonr1.Text = regex.Replace(txtKontonr1.Text, String.Empty)
-        txtKontonr2.Text = regex.Replace(txtKontonr2.Text, String.Empty)
-        txtKontonr3.Text = regex.Replace(txtKontonr3.Text, String.Empty)
-        txtKontonr4.Text = regex.Replace(txtKontonr4.Text, String.Empty)
-        txtKontonr5.Text = regex.Replace(txtKontonr5.Text, String.Empty)
-        txtKontonr6.Text = regex.Replace(txtKontonr6.Text, String.Empty)
-        txtKontonr7.Text = regex.Replace(txtKontonr7.Text, String.Empty)
-        txtKontonr8.Text = regex.Replace(txtKontonr8.Text, String.Empty)
-        txtKontonr9.Text = regex.Replace(txtKontonr9.Text, String.Empty)
-        txtKontonr10.Text = regex.Replace(txtKontonr10.Text, String.Empty)
+        txtKontonr1.Text = regex.Replace(txtKontonr1.Text.ToUpper(), String.Empty)
+        txtKontonr2.Text = regex.Replace(txtKontonr2.Text.ToUpper(), String.Empty)
+        txtKontonr3.Text = regex.Replace(txtKontonr3.Text.ToUpper(), String.Empty)
+        txtKontonr4.Text = regex.Replace(txtKontonr4.Text.ToUpper(), String.Empty)
+        txtKontonr5.Text = regex.Replace(txtKontonr5.Text.ToUpper(), String.Empty)
+        txtKontonr6.Text = regex.Replace(txtKontonr6.Text.ToUpper(), String.Empty)
+        txtKontonr7.Text = regex.Replace(txtKontonr7.Text.ToUpper(), String.Empty)
+        txtKontonr8.Text = regex.Replace(txtKontonr8.Text.ToUpper(), String.Empty)
+        txtKontonr9.Text = regex.Replace(txtKontonr9.Text.ToUpper(), String.Empty)
+        txtKontonr10.Text = regex.Replace(txtKontonr10.Text.ToUpper(), String.Empty)
         ' Empty boxes are skipped, so gaps between entries close up the next time the dialog
         ' opens.
         Dim Tmp As String = ""

@@ -40,7 +40,7 @@ Public Class ConfigurationTests
         Assert.Equal(Q(Path.Combine(folder, "GARVETRA-LIVE-Transfer.exe")) & " ""%l"" ", ClassesRoot.DefaultValue("Fibub4wxml\shell\open\command"))
     End Sub
 
-    ''' <summary>Job 2: the account numbers of a login are shown one a box, cleaned to 0-9A-Z and saved as "A|B".</summary>
+    ''' <summary>Job 2: the account numbers of a login are shown one a box, upper-cased, cleaned to 0-9A-Z and saved as "A|B".</summary>
     <Fact>
     Public Sub AccountNumbersAreCleanedAndSavedAsList()
         Dim folder = Install("[settings]", "exeCopyInfo=1", "[kontonr]", "name1=DE11|DE22")
@@ -53,7 +53,7 @@ Public Class ConfigurationTests
         Click("^Speichern$")
         Click("^Beenden$")
         Assert.True(Ended(program))
-        Assert.Contains("name1=DE11|DE22|33X" & vbCrLf, Ini(folder))
+        Assert.Contains("name1=DE11|DE22|DE33X" & vbCrLf, Ini(folder))
     End Sub
 
     ''' <summary>Job 3: Info opens the About box.</summary>
