@@ -230,6 +230,7 @@ Public Class frmSettings
             If AutoUpdate.AutoUpdate.UpdateFiles("") = True Then
                 MyBase.Dispose()
                 Application.Exit()
+                Exit Sub
             End If
         End If
         ' End Update

@@ -16,16 +16,17 @@ Public Class UpdateTests
         Return FileVersionInfo.GetVersionInfo(Path.Combine(folder, "GARVETRA-LIVE-Transfer.exe")).FileVersion
     End Function
 
-    ''' <summary>Job 4: the configuration window installs the newer file, keeps the old one and starts again.</summary>
+    ''' <summary>Job 4: on a first start the configuration window installs the newer file, keeps the old one, ends and starts again.</summary>
     <Fact>
     Public Sub ConfigurationInstallsUpdateAndRestarts()
         List("GARVETRA-LIVE-Transfer.exe;9.0.0.0")
-        Dim folder = Install("[settings]", "exeCopyInfo=1")
+        Dim folder = Install()
         Try
             Dim program = Start(folder)
             Assert.True(Ended(program))
             Assert.Equal("9.0.0.0", Version(folder))
             Assert.Equal("1.0.0.0", FileVersionInfo.GetVersionInfo(Path.Combine(folder, "GARVETRA-LIVE-Transfer.exe.old")).FileVersion)
+            Assert.True(Answer("^WICHTIGER HINWEIS$"))
             Assert.True(Shows("Konfiguration$"))
         Finally
             IO.File.Delete(Path.Combine(updates, "update.dat"))
