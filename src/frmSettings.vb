@@ -197,8 +197,8 @@ Public Class frmSettings
 
     ''' <summary>
     ''' On Yes the save runs through cmdSave.PerformClick. A successful save clears AnyChanged, so
-    ''' the nested Close does not ask again. If the save stops at a message, the flag stays set and
-    ''' the question comes back.
+    ''' the form closes. If the save stops at a message, the flag stays set and the form stays open
+    ''' with the changes unsaved.
     ''' </summary>
     Private Sub frmSettings_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         If AnyChanged = True Then
@@ -207,7 +207,7 @@ Public Class frmSettings
 
             If result = DialogResult.Yes Then
                 cmdSave.PerformClick()
-                Me.Close()
+                e.Cancel = AnyChanged
             ElseIf result = DialogResult.No Then
                 'Escape or close the application.
             ElseIf result = DialogResult.Cancel Then

@@ -74,6 +74,11 @@ Public Class ConfigurationTests
         Type("Anna") : Xdotool("key Tab") : Type(TokenA.ToUpper())
         Click("^Speichern$")
         Assert.True(Answer(AppTitle))
+        ' Yes on closing saves; the refused token keeps the window open
+        Click("^Beenden$")
+        Assert.True(Answer("^Beenden$"))
+        Assert.True(Answer(AppTitle))
+        Assert.False(program.WaitForExit(2000))
         Click("^Beenden$")
         Assert.True(Answer("^Beenden$", "Tab Return"))
         Assert.True(Ended(program))
