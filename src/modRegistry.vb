@@ -15,6 +15,8 @@ Module modRegistry
 					Return subKey.GetValue("InstallLocation").ToString()
 				End If
 			Catch
+			Finally
+				subKey?.Close()
 			End Try
 		Next
 		Return ""
@@ -36,6 +38,7 @@ Module modRegistry
 		' The native Uninstall view is searched first. Only when nothing matches there is the
 		' Wow6432Node view tried.
 		Dim res As String = FindByDisplayName(parentKey, "BankingZV")
+		parentKey.Close()
 		If (String.IsNullOrEmpty(res)) Then
 			parentKey = Registry.LocalMachine.OpenSubKey("Software\Wow6432Node\Microsoft\Windows\CurrentVersion\Uninstall")
 			' We could try other possibilities here
@@ -43,6 +46,7 @@ Module modRegistry
 				Return ""
 			End If
 			res = FindByDisplayName(parentKey, "BankingZV")
+			parentKey.Close()
 			If (Not String.IsNullOrEmpty(res)) Then
 				resPath = res
 			End If
@@ -71,7 +75,9 @@ Module modRegistry
 			' A missing TopBanking key or LastWallet value throws here and ends in the catch,
 			' giving "".
 			TKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Subsembly\TopBanking")
-			TValue = TKey.GetValue("LastWallet").ToString
+			Using TKey
+				TValue = TKey.GetValue("LastWallet").ToString
+			End Using
 			If My.Computer.FileSystem.FileExists(TValue) Then
 				Return TValue
 			End If
