@@ -22,10 +22,10 @@ Public Class frmMain
     Private arrPost As Collections.Specialized.NameValueCollection
     Private cts As New CancellationTokenSource()
 
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         'TLS 1.2 aktivieren
-        System.Net.ServicePointManager.SecurityProtocol = CType(3072, System.Net.SecurityProtocolType)
+        System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls12
 
         Me.Text = AppName
 
@@ -476,7 +476,7 @@ Public Class frmMain
         Return fileNameNew
     End Function
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles cmdCancel.Click
+    Private Sub cmdCancel_Click(sender As Object, e As EventArgs) Handles cmdCancel.Click
         If MessageBox.Show("Vorgang wirklich abbrechen?", AppName, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = System.Windows.Forms.DialogResult.Yes Then
             Try
                 ' Only an upload in progress can be cancelled; the completion handler then sees
