@@ -640,28 +640,28 @@ Public Class frmSettings
         SetAnyChangedStatus(True)
     End Sub
 
-    Private Sub txtUser1_TextChanged(ByVal sender As System.Object,
+    Private Sub txtToken1_TextChanged(ByVal sender As System.Object,
                                   ByVal e As System.EventArgs) Handles txtToken1.TextChanged
 
         SetAnyChangedStatus(True)
     End Sub
 
-    Private Sub txtUser2_TextChanged(ByVal sender As System.Object,
+    Private Sub txtToken2_TextChanged(ByVal sender As System.Object,
                                   ByVal e As System.EventArgs) Handles txtToken2.TextChanged
         SetAnyChangedStatus(True)
     End Sub
 
-    Private Sub txtUser3_TextChanged(ByVal sender As System.Object,
+    Private Sub txtToken3_TextChanged(ByVal sender As System.Object,
                                   ByVal e As System.EventArgs) Handles txtToken3.TextChanged
         SetAnyChangedStatus(True)
     End Sub
 
-    Private Sub txtUser4_TextChanged(ByVal sender As System.Object,
+    Private Sub txtToken4_TextChanged(ByVal sender As System.Object,
                                   ByVal e As System.EventArgs) Handles txtToken4.TextChanged
         SetAnyChangedStatus(True)
     End Sub
 
-    Private Sub txtUser5_TextChanged(ByVal sender As System.Object,
+    Private Sub txtToken5_TextChanged(ByVal sender As System.Object,
                                   ByVal e As System.EventArgs) Handles txtToken5.TextChanged
         SetAnyChangedStatus(True)
     End Sub
@@ -687,7 +687,7 @@ Public Class frmSettings
     Private Sub txtPwd5_TextChanged(ByVal sender As System.Object,
                                   ByVal e As System.EventArgs)
     End Sub
-    Private Sub CheckBox2_CheckedChanged(ByVal sender As System.Object,
+    Private Sub chkPDF1_CheckedChanged(ByVal sender As System.Object,
                                     ByVal e As System.EventArgs) Handles chkPDF1.CheckedChanged
         SetAnyChangedStatus(True)
     End Sub
@@ -860,47 +860,47 @@ Public Class frmSettings
 
     End Function
 
-    Private Sub CheckBox1_CheckedChanged(ByVal sender As System.Object,
+    Private Sub chkCSV1_CheckedChanged(ByVal sender As System.Object,
                                    ByVal e As System.EventArgs) Handles chkCSV1.CheckedChanged
         SetAnyChangedStatus(True)
     End Sub
 
-    Private Sub CheckBox3_CheckedChanged(ByVal sender As System.Object,
+    Private Sub chkPDF2_CheckedChanged(ByVal sender As System.Object,
                                    ByVal e As System.EventArgs) Handles chkPDF2.CheckedChanged
         SetAnyChangedStatus(True)
     End Sub
 
-    Private Sub CheckBox4_CheckedChanged(ByVal sender As System.Object,
+    Private Sub chkCSV2_CheckedChanged(ByVal sender As System.Object,
                                    ByVal e As System.EventArgs) Handles chkCSV2.CheckedChanged
         SetAnyChangedStatus(True)
     End Sub
 
-    Private Sub CheckBox5_CheckedChanged(ByVal sender As System.Object,
+    Private Sub chkPDF3_CheckedChanged(ByVal sender As System.Object,
                                    ByVal e As System.EventArgs) Handles chkPDF3.CheckedChanged
         SetAnyChangedStatus(True)
     End Sub
 
-    Private Sub CheckBox6_CheckedChanged(ByVal sender As System.Object,
+    Private Sub chkCSV3_CheckedChanged(ByVal sender As System.Object,
                                  ByVal e As System.EventArgs) Handles chkCSV3.CheckedChanged
         SetAnyChangedStatus(True)
     End Sub
 
-    Private Sub CheckBox7_CheckedChanged(ByVal sender As System.Object,
+    Private Sub chkPDF4_CheckedChanged(ByVal sender As System.Object,
                               ByVal e As System.EventArgs) Handles chkPDF4.CheckedChanged
         SetAnyChangedStatus(True)
     End Sub
 
-    Private Sub CheckBox8_CheckedChanged(ByVal sender As System.Object,
+    Private Sub chkCSV4_CheckedChanged(ByVal sender As System.Object,
                               ByVal e As System.EventArgs) Handles chkCSV4.CheckedChanged
         SetAnyChangedStatus(True)
     End Sub
 
-    Private Sub CheckBox9_CheckedChanged(ByVal sender As System.Object,
+    Private Sub chkPDF5_CheckedChanged(ByVal sender As System.Object,
                             ByVal e As System.EventArgs) Handles chkPDF5.CheckedChanged
         SetAnyChangedStatus(True)
     End Sub
 
-    Private Sub CheckBox10_CheckedChanged(ByVal sender As System.Object,
+    Private Sub chkCSV5_CheckedChanged(ByVal sender As System.Object,
                    ByVal e As System.EventArgs) Handles chkCSV5.CheckedChanged
         SetAnyChangedStatus(True)
     End Sub
@@ -1122,7 +1122,7 @@ Public Class frmSettings
         SetAnyChangedStatus(True)
     End Sub
 
-    Private Sub CheckBox3_CheckedChanged_1(sender As Object, e As EventArgs) Handles chkSUPA4.CheckedChanged
+    Private Sub chkSUPA4_CheckedChanged(sender As Object, e As EventArgs) Handles chkSUPA4.CheckedChanged
         SetAnyChangedStatus(True)
     End Sub
 
