@@ -514,9 +514,9 @@ Public Class frmSettings
     Private Sub ContextRemovePDF(sender As CheckBox)
         Dim extension = ""
 
-        If CType(sender.Text, String) = ".PDF" Then
+        If sender.Text = ".PDF" Then
             extension = ".pdf"
-        ElseIf CType(sender.Text, String) = ".CSV" Then
+        ElseIf sender.Text = ".CSV" Then
             extension = ".csv"
         End If
 
@@ -701,9 +701,8 @@ Public Class frmSettings
     Public Function DetermineCheckStateAndSetAction(ByVal sender As System.Windows.Forms.CheckBox,
                                                     submit As Boolean) As Boolean
 
-        Dim CheckBox = CType(sender, System.Windows.Forms.CheckBox)
-        If CheckBox.Checked = True Then
-            If CheckBox.Tag = "name1" Then
+        If sender.Checked = True Then
+            If sender.Tag = "name1" Then
                 If txtName1.Text = "" Then
                     MessageBox.Show("Name wurde nicht angegeben!", "Fehler", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     txtName1.Focus()
@@ -717,7 +716,7 @@ Public Class frmSettings
                 Dim missKnr = False
                 ' Account numbers are required only for bank data uploads, not for PDF. A key
                 ' missing from KontonrTemp counts the same as an empty value.
-                If (CheckBox.Text = ".CSV" Or CheckBox.Text = ".SUPA") And submit Then
+                If (sender.Text = ".CSV" Or sender.Text = ".SUPA") And submit Then
                     missKnr = False
                     If KontonrTemp.ContainsKey("name1") = False Then
                         missKnr = True
@@ -731,7 +730,7 @@ Public Class frmSettings
                 End If
             End If
 
-            If CheckBox.Tag = "name2" Then
+            If sender.Tag = "name2" Then
                 If txtName2.Text = "" Then
                     MessageBox.Show("Name wurde nicht angegeben!", "Fehler", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     txtName2.Focus()
@@ -743,7 +742,7 @@ Public Class frmSettings
                     Return False
                 End If
                 Dim missKnr = False
-                If (CheckBox.Text = ".CSV" Or CheckBox.Text = ".SUPA") And submit Then
+                If (sender.Text = ".CSV" Or sender.Text = ".SUPA") And submit Then
                     missKnr = False
                     If KontonrTemp.ContainsKey("name2") = False Then
                         missKnr = True
@@ -757,7 +756,7 @@ Public Class frmSettings
                 End If
             End If
 
-            If CheckBox.Tag = "name3" Then
+            If sender.Tag = "name3" Then
                 If txtName3.Text = "" Then
                     MessageBox.Show("Name wurde nicht angegeben!", "Fehler", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     txtName3.Focus()
@@ -769,7 +768,7 @@ Public Class frmSettings
                     Return False
                 End If
                 Dim missKnr = False
-                If (CheckBox.Text = ".CSV" Or CheckBox.Text = ".SUPA") And submit Then
+                If (sender.Text = ".CSV" Or sender.Text = ".SUPA") And submit Then
                     missKnr = False
                     If KontonrTemp.ContainsKey("name3") = False Then
                         missKnr = True
@@ -783,7 +782,7 @@ Public Class frmSettings
                 End If
             End If
 
-            If CheckBox.Tag = "name4" Then
+            If sender.Tag = "name4" Then
                 If txtName4.Text = "" Then
                     MessageBox.Show("Name wurde nicht angegeben!", "Fehler", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     txtName4.Focus()
@@ -795,7 +794,7 @@ Public Class frmSettings
                     Return False
                 End If
                 Dim missKnr = False
-                If (CheckBox.Text = ".CSV" Or CheckBox.Text = ".SUPA") And submit Then
+                If (sender.Text = ".CSV" Or sender.Text = ".SUPA") And submit Then
                     missKnr = False
                     If KontonrTemp.ContainsKey("name4") = False Then
                         missKnr = True
@@ -809,7 +808,7 @@ Public Class frmSettings
                 End If
             End If
 
-            If CheckBox.Tag = "name5" Then
+            If sender.Tag = "name5" Then
                 If txtName5.Text = "" Then
                     MessageBox.Show("Name wurde nicht angegeben!", "Fehler", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     txtName5.Focus()
@@ -821,7 +820,7 @@ Public Class frmSettings
                     Return False
                 End If
                 Dim missKnr = False
-                If (CheckBox.Text = ".CSV" Or CheckBox.Text = ".SUPA") And submit Then
+                If (sender.Text = ".CSV" Or sender.Text = ".SUPA") And submit Then
                     missKnr = False
                     If KontonrTemp.ContainsKey("name5") = False Then
                         missKnr = True
@@ -839,18 +838,18 @@ Public Class frmSettings
             ' nameN_aktiv flag; the one shared verb is handled in cmdSave_Click after all boxes
             ' are processed.
             If submit Then
-                If CheckBox.Text = ".PDF" Then
+                If sender.Text = ".PDF" Then
                     ContextAddPDF(sender)
-                ElseIf CheckBox.Text = ".CSV" Or CheckBox.Text = ".SUPA" Then
+                ElseIf sender.Text = ".CSV" Or sender.Text = ".SUPA" Then
                     Call MySaveSetting("login", sender.Tag & "_aktiv", "1")
                 End If
             End If
         Else
             ' Unticking removes the PDF verb for the stored name even if none was there.
             If submit Then
-                If CheckBox.Text = ".PDF" Then
+                If sender.Text = ".PDF" Then
                     ContextRemovePDF_NEW(sender)
-                ElseIf (CheckBox.Text = ".CSV" Or CheckBox.Text = ".SUPA") And Not Controls.OfType(Of CheckBox).Any(Function(c) c.Tag = sender.Tag And c.Text <> ".PDF" And c.Checked) Then
+                ElseIf (sender.Text = ".CSV" Or sender.Text = ".SUPA") And Not Controls.OfType(Of CheckBox).Any(Function(c) c.Tag = sender.Tag And c.Text <> ".PDF" And c.Checked) Then
                     Call MySaveSetting("login", sender.Tag & "_aktiv", "0")
                 End If
             End If

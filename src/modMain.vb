@@ -115,7 +115,7 @@ Module modMain
                     Try
                         Dim response As WebResponse = request.GetResponse
                         Dim reader As New StreamReader(response.GetResponseStream())
-                        Dim returnFromServer As [String] = reader.ReadToEnd()
+                        Dim returnFromServer As String = reader.ReadToEnd()
                         response.Close()
                         writeLogProgress("API ABRUF: " & returnFromServer)
                         If String.IsNullOrEmpty(returnFromServer) Then
