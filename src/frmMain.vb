@@ -424,7 +424,6 @@ Public Class frmMain
             End If
         Catch e As WebException
             MessageBox.Show(e.Message, AppName, MessageBoxButtons.OK, MessageBoxIcon.Error)
-        Finally
         End Try
 
         Return True

@@ -268,8 +268,6 @@ Public Class frmSettings
             Call MySaveSetting("settings", "exeCopyInfo", "1")
         End If
 
-        Dim Kontonr = ""
-        Dim cc As New clsCrypt
 
         Dim copyPathGarvetraStarXml = ""
         copyPathGarvetraStarXml = CStr(MyGetSetting(AppNameSetting, "settings", "copyPathGarvetraStarXml", ""))

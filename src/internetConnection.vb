@@ -3,7 +3,6 @@ Imports System.Net
 Public Class internetConnection
 	Public Shared Function isAvailable() As Boolean
         Dim url As String = "http://www.connection-test.example"
-        Dim timeout As Boolean = 0
 
         If String.IsNullOrEmpty(url) Then 'If no URL was specified
             Return False

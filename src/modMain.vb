@@ -138,20 +138,14 @@ Module modMain
 
         writeLogProgress("arrFileContent: " & String.Join(",", arrFileContent))
 
-        Dim commentDate As String()
-        ReDim commentDate(-1)
         Dim rundrufCSV As String()
         ReDim rundrufCSV(-1)
         Dim rundrufCSVAccount As New Dictionary(Of String, String)
 
 
-        Dim dateFrom As String = ""
         Dim processExport As New Process()
         Dim startInfo As New ProcessStartInfo
 
-
-        dateFrom = Date.Now.AddDays(-50).ToString("yyyy-MM-dd")
-        Dim dateFromForExport As String = Date.Now.AddDays(-50).ToString("yyyy-MM-dd")
 
         For Each row In arrFileContent
             row = row.Replace(vbLf, "").Replace(vbCr, "").Replace(vbCrLf, "").Trim
@@ -163,7 +157,6 @@ Module modMain
                     If Not rundrufCSVAccount.ContainsKey(iban) Then
                         rundrufCSVAccount.Add(iban, rundrufDatum)
                     End If
-                Else
                 End If
             End If
         Next
@@ -294,7 +287,6 @@ Module modMain
                                 While Not MyReader.EndOfData
                                     Dim currentRow As String() = MyReader.ReadFields()
                                     If header Is Nothing Then
-                                        ReDim Preserve header(currentRow.Length)
                                         header = currentRow
                                     Else
                                         If header(8) = "AcctTpCd" And header(10) = "LastBookgId" And header(13) = "BalAmt" And header(14) = "BalCdtDbtInd" Then
@@ -494,7 +486,6 @@ Module modMain
         Dim msg As String = "ExitCode: " & exitCode
         If Banking4WExitCodes.ContainsKey(exitCode) Then
             msg = Banking4WExitCodes(exitCode) & "(" & exitCode & ")"
-        Else
         End If
 
         Return msg
