@@ -22,35 +22,35 @@ Partial Class frmRundrufQuestion
     'Das Bearbeiten mit dem Code-Editor ist nicht möglich.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Button1 = New Button()
-        Button2 = New Button()
+        btnOhneRundruf = New Button()
+        btnMitRundruf = New Button()
         Label2 = New Label()
         btnCancel = New Button()
         SuspendLayout()
         ' 
-        ' Button1
+        ' btnOhneRundruf
         ' 
-        Button1.Anchor = AnchorStyles.Bottom Or AnchorStyles.Left
-        Button1.DialogResult = DialogResult.Yes
-        Button1.Font = New Font("Segoe UI", 12F, FontStyle.Bold, GraphicsUnit.Point, CByte(0))
-        Button1.Location = New Point(12, 58)
-        Button1.Name = "Button1"
-        Button1.Size = New Size(190, 74)
-        Button1.TabIndex = 0
-        Button1.Text = "OHNE" & vbCrLf & "Rundruf"
-        Button1.UseVisualStyleBackColor = True
+        btnOhneRundruf.Anchor = AnchorStyles.Bottom Or AnchorStyles.Left
+        btnOhneRundruf.DialogResult = DialogResult.Yes
+        btnOhneRundruf.Font = New Font("Segoe UI", 12F, FontStyle.Bold, GraphicsUnit.Point, CByte(0))
+        btnOhneRundruf.Location = New Point(12, 58)
+        btnOhneRundruf.Name = "btnOhneRundruf"
+        btnOhneRundruf.Size = New Size(190, 74)
+        btnOhneRundruf.TabIndex = 0
+        btnOhneRundruf.Text = "OHNE" & vbCrLf & "Rundruf"
+        btnOhneRundruf.UseVisualStyleBackColor = True
         ' 
-        ' Button2
+        ' btnMitRundruf
         ' 
-        Button2.Anchor = AnchorStyles.Bottom Or AnchorStyles.Right
-        Button2.DialogResult = DialogResult.No
-        Button2.Font = New Font("Segoe UI", 12F, FontStyle.Bold, GraphicsUnit.Point, CByte(0))
-        Button2.Location = New Point(210, 58)
-        Button2.Name = "Button2"
-        Button2.Size = New Size(190, 74)
-        Button2.TabIndex = 1
-        Button2.Text = "MIT" & vbCrLf & "Rundruf"
-        Button2.UseVisualStyleBackColor = True
+        btnMitRundruf.Anchor = AnchorStyles.Bottom Or AnchorStyles.Right
+        btnMitRundruf.DialogResult = DialogResult.No
+        btnMitRundruf.Font = New Font("Segoe UI", 12F, FontStyle.Bold, GraphicsUnit.Point, CByte(0))
+        btnMitRundruf.Location = New Point(210, 58)
+        btnMitRundruf.Name = "btnMitRundruf"
+        btnMitRundruf.Size = New Size(190, 74)
+        btnMitRundruf.TabIndex = 1
+        btnMitRundruf.Text = "MIT" & vbCrLf & "Rundruf"
+        btnMitRundruf.UseVisualStyleBackColor = True
         ' 
         ' Label2
         ' 
@@ -80,8 +80,8 @@ Partial Class frmRundrufQuestion
         ControlBox = False
         Controls.Add(btnCancel)
         Controls.Add(Label2)
-        Controls.Add(Button2)
-        Controls.Add(Button1)
+        Controls.Add(btnMitRundruf)
+        Controls.Add(btnOhneRundruf)
         Font = New Font("Segoe UI", 9F, FontStyle.Regular, GraphicsUnit.Point, CByte(0))
         Margin = New Padding(3, 4, 3, 4)
         Name = "frmRundrufQuestion"
@@ -91,8 +91,8 @@ Partial Class frmRundrufQuestion
 
     End Sub
 
-    Friend WithEvents Button1 As Button
-    Friend WithEvents Button2 As Button
+    Friend WithEvents btnOhneRundruf As Button
+    Friend WithEvents btnMitRundruf As Button
     Friend WithEvents Label2 As Label
     Friend WithEvents btnCancel As Button
 End Class

@@ -6,14 +6,14 @@ Public Class frmRundrufQuestion
     ''' <summary>
     ''' Returns DialogResult.Yes, which means skipping the Rundruf ("OHNE").
     ''' </summary>
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+    Private Sub btnOhneRundruf_Click(sender As Object, e As EventArgs) Handles btnOhneRundruf.Click
         Close()
     End Sub
 
     ''' <summary>
     ''' Returns DialogResult.No, which means running the Rundruf ("MIT").
     ''' </summary>
-    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
+    Private Sub btnMitRundruf_Click(sender As Object, e As EventArgs) Handles btnMitRundruf.Click
         Close()
     End Sub
 

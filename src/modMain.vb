@@ -200,13 +200,13 @@ Module modMain
             Return False
         End If
 
-        Dim userNeedToConfirm As Boolean = False
+        Dim ohneRundruf As Boolean = False
 
         'frmRundrufQuestion
         If Not automatik Then
             Select Case frmRundrufQuestion.ShowDialog()
                 Case DialogResult.Yes
-                    userNeedToConfirm = True
+                    ohneRundruf = True
                 Case DialogResult.Cancel
                     Environment.Exit(0)
                 Case DialogResult.No
@@ -216,7 +216,7 @@ Module modMain
 
         Dim returnCodeProcessRundruf As String = "0"
 
-        If Not userNeedToConfirm Then
+        If Not ohneRundruf Then
             writeLogProgress("Rundruf auslösen: " & returnCodeProcessRundruf)
             processExport = New Process()
             startInfo = New ProcessStartInfo
