@@ -20,7 +20,6 @@ Public Class frmMain
     Public pathCopyXml As String = ""
     Public client As New clsWebdownload()
     Private arrPost As Collections.Specialized.NameValueCollection
-    Private cts As New CancellationTokenSource()
 
     Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
